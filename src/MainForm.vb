@@ -67,9 +67,14 @@ Public Class MainForm
 
     Private Sub btnSetcom_Click(sender As Object, e As EventArgs) Handles btnSetcom.Click
         OK2Save = True
-        comPort.PortName = SPort
-        ' CInt ignores the leading spaces, so "  9600" becomes 9600.
-        comPort.BaudRate = CInt(SBaud)
+        Try
+            comPort.PortName = SPort
+            ' CInt ignores the leading spaces, so "  9600" becomes 9600.
+            comPort.BaudRate = CInt(SBaud)
+        Catch ex As Exception
+            MsgBox(ex.Message)
+            Exit Sub
+        End Try
         comPort.DataBits = 8
         comPort.Parity = IO.Ports.Parity.None
         comPort.StopBits = IO.Ports.StopBits.One
@@ -113,7 +118,7 @@ Public Class MainForm
             MsgBox(ex.Message)
         End Try
         If comPort.IsOpen Then
-            btnConnect.Visible = False
+            btnConnect.Enabled = False
             btnClear.Enabled = True
             ' This appends to the title each time a connection succeeds.
             ActiveForm.Text &= Space(20) & "Communications Port Settings are: " & SPort & " using BaudRate of: " & SBaud
@@ -143,7 +148,11 @@ Public Class MainForm
         UResponse = ""
         ' The text is sent exactly as typed. A cancelled InputBox gives "", and that is what gets
         ' written.
-        comPort.Write(UC)
+        Try
+            comPort.Write(UC)
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
         btnSend.Enabled = False
         btnClear.Enabled = True
         RTimer.Enabled = True
@@ -222,21 +231,20 @@ Public Class MainForm
     End Sub
 
     Public Sub RWait()
-        ' Pumps UI messages until DataReceived sets OnlineV, so the CVerif and RTimer ticks can
-        ' still run while this waits.
-        While OnlineV = False
+        ' Pumps UI messages until DataReceived sets OnlineV or the CVerif tick has given up, so the
+        ' CVerif and RTimer ticks can still run while this waits.
+        While OnlineV = False AndAlso CVerif.Enabled
             Application.DoEvents()
         End While
     End Sub
 
     ''' <summary>
-    ''' Runs on the serial port's worker thread, not the UI thread. Each call replaces RBuffer with
-    ''' only the bytes read this time. UResponse and OnlineV are set only when that chunk contains
-    ''' ";".
+    ''' Runs on the serial port's worker thread, not the UI thread. Each call adds the bytes read
+    ''' this time to RBuffer. UResponse and OnlineV are set only when RBuffer contains ";".
     ''' </summary>
     Friend Sub DataReceived(sender As Object, e As IO.Ports.SerialDataReceivedEventArgs)
         Try
-            RBuffer = comPort.ReadExisting()
+            RBuffer &= comPort.ReadExisting()
             If InStr(RBuffer, ";") Then
                 UResponse = RBuffer
                 OnlineV = True

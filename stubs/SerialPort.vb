@@ -2,7 +2,8 @@
 ' throws NotImplementedException from the ReceivedBytesThreshold and DiscardNull setters, cannot
 ' open a pseudo-terminal and never raises DataReceived. Declared in System.IO.Ports, this class
 ' takes the place of System.dll's; Parity, StopBits and the DataReceived types stay System's.
-' It holds only the members the program uses, and does the work on the device file itself.
+' It holds only the members the program uses, and does the work on the device file itself. Like
+' the real class, it refuses an empty port name, a baud rate of 0 and a write to a closed port.
 Namespace Global.System.IO.Ports
 
     Public Class SerialPort
@@ -10,8 +11,29 @@ Namespace Global.System.IO.Ports
 
         Public Event DataReceived As SerialDataReceivedEventHandler
 
+        Private name As String
+        Private baud As Integer = 9600
+
         Public Property PortName As String
-        Public Property BaudRate As Integer = 9600
+            Get
+                Return name
+            End Get
+            Set(value As String)
+                If String.IsNullOrEmpty(value) Then Throw New ArgumentException("The port name is empty.")
+                name = value
+            End Set
+        End Property
+
+        Public Property BaudRate As Integer
+            Get
+                Return baud
+            End Get
+            Set(value As Integer)
+                If value <= 0 Then Throw New ArgumentOutOfRangeException(NameOf(BaudRate), "The baud rate must be above 0.")
+                baud = value
+            End Set
+        End Property
+
         Public Property DataBits As Integer = 8
         Public Property Parity As Parity = Parity.None
         Public Property StopBits As StopBits = StopBits.One
@@ -86,6 +108,7 @@ Namespace Global.System.IO.Ports
         End Sub
 
         Public Sub Write(text As String)
+            If Not opened Then Throw New InvalidOperationException("The port is closed.")
             Dim bytes = System.Text.Encoding.ASCII.GetBytes(text)
             writer.Write(bytes, 0, bytes.Length)
             writer.Flush()

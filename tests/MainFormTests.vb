@@ -50,6 +50,15 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub Set_BeforeChoosingPortAndRate_ShowsErrorAndAppliesNothing()
+        Using dialogs As New Dialogs()
+            form.btnSetcom.PerformClick()
+            Assert.Equal({"The port name is empty."}, dialogs.Messages)
+        End Using
+        Assert.NotEqual(Color.Pink, form.lblONLINE.BackColor)
+    End Sub
+
+    <Fact>
     Public Sub Connect_SendsIdAndTurnsGreenOnReply()
         Connect(form, unit.Link)
         Assert.True(form.comPort.IsOpen)
@@ -61,6 +70,23 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub Connect_UnitNeverAnswers_TurnsRedAndReturns()
+        SetPort(form, unit.Link)
+        unit.Signal("STOP")
+        Try
+            Using dialogs As New Dialogs()
+                form.btnConnect.PerformClick()
+                Assert.StartsWith("Unit Settings must be correct!", dialogs.Messages.Single())
+            End Using
+            Assert.Equal(Color.Red, form.lblONLINE.BackColor)
+        Finally
+            unit.Signal("CONT")
+        End Try
+        ' The unit now sends back the "id;" it held; read it before the port closes.
+        Pump(Function() form.OnlineV)
+    End Sub
+
+    <Fact>
     Public Sub Send_ShowsOnlyRepliesWithSemicolon()
         Connect(form, unit.Link)
         Send(form, "hello")
@@ -69,6 +95,16 @@ Public Class MainFormTests
         Send(form, "hello;")
         Assert.Equal("hello;", form.rtbReceived.Text)
         Assert.Equal("hello;", GlobalVariables.DSPResponse)
+
+        ' A reply that arrives in two pieces is shown whole.
+        form.btnClear.PerformClick()
+        Using New Dialogs("hel")
+            form.btnSend.PerformClick()
+        End Using
+        Pump(Function() form.RBuffer = "hel")
+        form.comPort.Write("lo;")
+        Pump(Function() Not form.RTimer.Enabled)
+        Assert.Equal("hello;", form.rtbReceived.Text)
     End Sub
 
     <Fact>
@@ -91,6 +127,15 @@ Public Class MainFormTests
         Assert.False(GlobalVariables.Online)
         Assert.False(form.btnDisconnect.Enabled)
         Assert.True(form.btnConnect.Enabled)
+
+        form.btnClear.PerformClick()
+        Using dialogs As New Dialogs("hello;")
+            form.btnSend.PerformClick()
+            Assert.Equal({"The port is closed."}, dialogs.Messages)
+        End Using
+
+        Connect(form, unit.Link)
+        Assert.True(form.comPort.IsOpen)
     End Sub
 
     <Fact>

@@ -18,9 +18,14 @@ Public Class Unit
         UserSteps.Pump(Function() IO.File.Exists(link))
     End Sub
 
+    ''' <summary>Sends the unit a signal: STOP keeps it from answering until CONT.</summary>
+    Public Sub Signal(name As String)
+        Process.Start("kill", "-" & name & " " & socat.Id).WaitForExit()
+    End Sub
+
     ''' <summary>Stops the unit with TERM, so that socat removes its link.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        Process.Start("kill", socat.Id.ToString()).WaitForExit()
+        Signal("TERM")
         socat.WaitForExit()
     End Sub
 End Class
