@@ -34,7 +34,6 @@ Public Class MainForm
         PortList = IO.Ports.SerialPort.GetPortNames
         ' This is a string sort, so "COM10" comes before "COM2".
         Array.Sort(PortList)
-        PortList.GetLength(0)
         For ColIndex = 0 To UBound(PortList)
             cmbPort.Items.Add(PortList(ColIndex))
         Next ColIndex
