@@ -19,10 +19,9 @@ Public Class MainForm
     Friend comPort As IO.Ports.SerialPort = New IO.Ports.SerialPort
     Private Delegate Sub AccessFormMarshalDelegate(textToDisplay As String)
     Friend Delegate Sub SerialDataReceivedEventHandlerDelegate(sender As Object, e As System.IO.Ports.SerialDataReceivedEventArgs)
-    Private SerialDataReceivedEventHandler1 As SerialDataReceivedEventHandler = AddressOf DataReceived
 
     Private Sub MainForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        AddHandler comPort.DataReceived, SerialDataReceivedEventHandler1
+        AddHandler comPort.DataReceived, AddressOf DataReceived
         SPBaudInitializations()
         GComputerPorts()
         gbxComsettings.Visible = True
